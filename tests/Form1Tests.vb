@@ -2,7 +2,7 @@ Public Class Form1Tests
     Private ReadOnly Datei As String = Path.Combine(Application.StartupPath, "easyTBS.txt")
     Private Active As Form
     Private Names As String()
-    Private Selected As Integer = -1
+    Private Selected As Integer
     Private Focused As Control
     Private Clip As String
     Private Took As Long
