@@ -14,7 +14,7 @@ Public Class Form1
     Private SndDatei As String = ""
     Private Titel As String = "Bedienungsanleitung für EasyTBS"
     ''' <summary>
-    ''' Holds at most 32000 file lines, leaving one slot for the closing marker.
+    ''' Holds the file lines, leaving one slot for the closing marker; grown for longer files.
     ''' </summary>
     Private txt(32000) As String
     Private Zeile As String = Nothing
@@ -28,6 +28,7 @@ Public Class Form1
             DatIn = FreeFile()
             FileOpen(DatIn, Datei, OpenMode.Input)
             While Not EOF(DatIn)
+                If i = UBound(txt) Then ReDim Preserve txt(i * 2)
                 txt(i) = LineInput(DatIn)
                 ' Mid(…, 5) drops the four-character prefix, e.g. "TBS:Gruss" is listed as
                 ' "Gruss". The prefix test is case-sensitive.
@@ -70,6 +71,7 @@ Public Class Form1
         Select Case e.KeyChar
             Case Chr(13) 'Enter
                 p = ListBox1.SelectedIndex
+                If p < 0 Then Exit Select
                 Zeile = "TBS:" & ListBox1.Items(p)
                 Clipboard.Clear()
                 For j = 0 To MaxZeilen
@@ -84,7 +86,7 @@ Public Class Form1
                     ' next header ends the loop.
                     If txt(j) = Zeile Then b = 1
                 Next j
-                Clipboard.SetText(Clip)
+                If Clip <> "" Then Clipboard.SetText(Clip)
                 ' Alt+Tab returns focus to the previous application. The 1250 ms timer gives that
                 ' switch time to finish before Ctrl+V is sent.
                 SendKeys.Send("%{TAB}")
