@@ -10,7 +10,7 @@ Public Class Form1
     Private i As Integer = 0
     Private MaxZeilen As Integer = 0
     Private Psnd As Integer = 0
-    Private pp As String = Application.StartupPath
+    Private Pfad As String = Application.StartupPath
     Private SndDatei As String = ""
     Private Titel As String = "Bedienungsanleitung für EasyTBS"
     ''' <summary>
@@ -22,8 +22,8 @@ Public Class Form1
     Private Property AcceptButtonvbOKOnly As Boolean
 
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If Not pp.EndsWith("\") Then pp = pp & "\"
-        Datei = pp & Datei
+        If Not Pfad.EndsWith("\") Then Pfad = Pfad & "\"
+        Datei = Pfad & Datei
         If Dir(Datei) <> "" Then
             DatIn = FreeFile()
             FileOpen(DatIn, Datei, OpenMode.Input)
