@@ -65,7 +65,7 @@ Public Class Form1
     End Sub
 
     Private Sub ListBox1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ListBox1.KeyPress
-        Dim b As Integer = 0
+        Dim Gefunden As Integer = 0
         Dim j As Integer = 0
         Dim p As Integer = 0
         Select Case e.KeyChar
@@ -75,7 +75,7 @@ Public Class Form1
                 Zeile = "TBS:" & ListBox1.Items(p)
                 Clipboard.Clear()
                 For j = 0 To MaxZeilen
-                    If b <> 0 Then
+                    If Gefunden <> 0 Then
                         If txt(j).StartsWith("TBS:") Then Exit For
                         ' Every body line is preceded by CR LF, so the pasted text starts with a
                         ' line break.
@@ -84,7 +84,7 @@ Public Class Form1
                     ' This is checked after the append, so the header line itself is never copied.
                     ' With duplicate names, only the first snippet's body is used, because the
                     ' next header ends the loop.
-                    If txt(j) = Zeile Then b = 1
+                    If txt(j) = Zeile Then Gefunden = 1
                 Next j
                 If Clip <> "" Then Clipboard.SetText(Clip)
                 ' Alt+Tab returns focus to the previous application. The 1250 ms timer gives that
