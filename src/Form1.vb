@@ -44,20 +44,20 @@ Public Class Form1
             If ListBox1.Items.Count > 0 Then ListBox1.SetSelected(0, True)
             FileClose(DatIn)
         Else
-            Zeile = "Die Datei " & Datei & " Existiert nicht!" & Chr(13) & Chr(10)
-            Zeile = Zeile & "Sie muss zuerst erstellt werden! Ihr Aufbau ist einfach:" & Chr(13) & Chr(10)
-            Zeile = Zeile & "Ein Textbaustein (TBS) beginnt mit den Großbuchstaben TBS und einem Doppelpunkt!" & Chr(13) & Chr(10)
-            Zeile = Zeile & "Dahinter der Name, den Sie für den Baustein vergeben wollen." & Chr(13) & Chr(10)
-            Zeile = Zeile & "Nun schreiben Sie auf den Folgezeilen den TBS. Leerzeilen sind erlaubt." & Chr(13) & Chr(10)
-            Zeile = Zeile & "Den nächsten TBS beginnen Sie wieder auf einer neuen Zeile." & Chr(13) & Chr(10)
-            Zeile = Zeile & "Wo der TBS eingefügt wird ist egal, weil die vergebenen Namen ohnehin" & Chr(13) & Chr(10)
-            Zeile = Zeile & "beim Programmstart alphabetisch in einem Listenfeld angezeigt werden." & Chr(13) & Chr(10)
-            Zeile = Zeile & "Diese EasyTBS-Datei muss mit einem Standardeditor erstellt werden" & Chr(13) & Chr(10)
-            Zeile = Zeile & "und muss im selben Ordner wie EasyTBS.Exe vorhanden sein." & Chr(13) & Chr(10)
-            Zeile = Zeile & "Bedienung:" & Chr(13) & Chr(10)
-            Zeile = Zeile & "Starten Sie EasyTBS via Hotkey und wählen den benötigten TBS mit Enter." & Chr(13) & Chr(10)
-            Zeile = Zeile & "EasyTBS wird beendet, Sie kehren in Ihre Anwendung zurück und finden " & Chr(13) & Chr(10)
-            Zeile = Zeile & "dort sofort den gewählten TBS in Ihrer Anwendung wieder!" & Chr(13) & Chr(10)
+            Zeile = "Die Datei " & Datei & " Existiert nicht!" & vbCrLf
+            Zeile = Zeile & "Sie muss zuerst erstellt werden! Ihr Aufbau ist einfach:" & vbCrLf
+            Zeile = Zeile & "Ein Textbaustein (TBS) beginnt mit den Großbuchstaben TBS und einem Doppelpunkt!" & vbCrLf
+            Zeile = Zeile & "Dahinter der Name, den Sie für den Baustein vergeben wollen." & vbCrLf
+            Zeile = Zeile & "Nun schreiben Sie auf den Folgezeilen den TBS. Leerzeilen sind erlaubt." & vbCrLf
+            Zeile = Zeile & "Den nächsten TBS beginnen Sie wieder auf einer neuen Zeile." & vbCrLf
+            Zeile = Zeile & "Wo der TBS eingefügt wird ist egal, weil die vergebenen Namen ohnehin" & vbCrLf
+            Zeile = Zeile & "beim Programmstart alphabetisch in einem Listenfeld angezeigt werden." & vbCrLf
+            Zeile = Zeile & "Diese EasyTBS-Datei muss mit einem Standardeditor erstellt werden" & vbCrLf
+            Zeile = Zeile & "und muss im selben Ordner wie EasyTBS.Exe vorhanden sein." & vbCrLf
+            Zeile = Zeile & "Bedienung:" & vbCrLf
+            Zeile = Zeile & "Starten Sie EasyTBS via Hotkey und wählen den benötigten TBS mit Enter." & vbCrLf
+            Zeile = Zeile & "EasyTBS wird beendet, Sie kehren in Ihre Anwendung zurück und finden " & vbCrLf
+            Zeile = Zeile & "dort sofort den gewählten TBS in Ihrer Anwendung wieder!" & vbCrLf
             Zeile = Zeile & "ESCAPE beendet EasyTBS, aber ohne Ihre Auswahl!"
             MessageBox.Show(Zeile, Titel)
             Close()
@@ -79,7 +79,7 @@ Public Class Form1
                         If txt(j).StartsWith("TBS:") Then Exit For
                         ' Every body line is preceded by CR LF, so the pasted text starts with a
                         ' line break.
-                        Clip = Clip & Chr(13) & Chr(10) & txt(j)
+                        Clip = Clip & vbCrLf & txt(j)
                     End If
                     ' This is checked after the append, so the header line itself is never copied.
                     ' With duplicate names, only the first snippet's body is used, because the
